@@ -67,11 +67,6 @@ Partial Public Class SelviLix_Frm
     'Panel用(かわいい)の定数(いじらなくてOK)
     Private RangeMax As Double
     ''' <summary>
-    ''' This value is in milliseconds. One second holds 1000 / 128 = 7.8125 of these windows.
-    ''' Because it is a Const, the value is fixed at compile time and cannot be set at run time.
-    ''' </summary>
-    Private Const SPSAveTimeLen_msec As Double = 128 '表示するのは連続測定では512msecごとであれ何秒でも意味がない
-    ''' <summary>
     ''' This value is in minutes, as the note says. 60 minutes is 3600 seconds, or 3,600,000 ms when
     ''' compared with millisecond values such as SPSAveTimeLen_msec.
     ''' </summary>
