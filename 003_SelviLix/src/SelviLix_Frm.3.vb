@@ -237,8 +237,8 @@ Partial Public Class SelviLix_Frm
             ' COMが後につく数値部分を取り出し、数値配列に格納
             For i = 0 To UBound(Ports)
                 ' The number after "COM" is the sort key, so COM10 sorts after COM2. A name that
-                ' is not "COM" followed by digits makes Int32.Parse throw.
-                SortKey(i) = Int32.Parse(Ports(i).Substring(3))
+                ' is not "COM" followed by digits, such as a device path, gets the key 0.
+                SortKey(i) = CInt(Val(Ports(i).Substring(3)))
             Next
 
             ' 文字列配列の並べ替え（数値配列と同期）
