@@ -56,19 +56,25 @@ Namespace IO.Ports
 
         Public Sub Open()
             ' raw with min 0 time 1: a read returns what has come, or nothing after 0.1 s.
-            Dim line As String = String.Format("-F {0} {1} raw -echo cs{2} {3} -cstopb -crtscts min 0 time 1",
-                PortName, BaudRate, DataBits, If(PortParity = Parity.Odd, "parenb parodd", "-parenb"))
-            Using stty As Process = Process.Start(New ProcessStartInfo("stty", line) With {.UseShellExecute = False, .RedirectStandardError = True})
-                Dim err As String = stty.StandardError.ReadToEnd()
-                stty.WaitForExit()
-                If stty.ExitCode <> 0 Then Throw New IOException(PortName & ": " & err.Trim())
-            End Using
+            Dim err As String = Stty(String.Format("{0} raw -echo cs{1} -cstopb -crtscts min 0 time 1", BaudRate, DataBits))
+            If err <> "" Then Throw New IOException(PortName & ": " & err)
+            ' A pseudo-terminal carries no parity bit and refuses this setting, so its answer is not checked.
+            Stty(If(PortParity = Parity.Odd, "parenb parodd", "-parenb"))
             Fd = open(PortName, O_RDWR Or O_NOCTTY)
             If Fd < 0 Then Throw New IOException(PortName & ": open failed, errno " & Marshal.GetLastWin32Error())
             tcflush(Fd, TCIFLUSH)
             Reader = New Thread(AddressOf ReadLoop) With {.IsBackground = True}
             Reader.Start()
         End Sub
+
+        ''' <summary>Sets the line with stty; returns its error text, empty when it succeeded.</summary>
+        Private Function Stty(ByVal Settings As String) As String
+            Using p As Process = Process.Start(New ProcessStartInfo("stty", "-F " & PortName & " " & Settings) With {.UseShellExecute = False, .RedirectStandardError = True})
+                Dim err As String = p.StandardError.ReadToEnd()
+                p.WaitForExit()
+                Return If(p.ExitCode = 0, "", err.Trim())
+            End Using
+        End Function
 
         Private Sub ReadLoop()
             Dim buf(4095) As Byte
@@ -150,13 +156,13 @@ Namespace IO.Ports
         End Sub
 
         Private Const O_RDWR As Integer = 2, O_NOCTTY As Integer = &H100, TCIFLUSH As Integer = 0
-        <DllImport("libc", SetLastError:=True)> Private Shared Function open(ByVal path As String, ByVal flags As Integer) As Integer
+        <DllImport("libc", EntryPoint:="open", SetLastError:=True)> Private Shared Function open(ByVal path As String, ByVal flags As Integer) As Integer
         End Function
-        <DllImport("libc", SetLastError:=True)> Private Shared Function read(ByVal fd As Integer, ByVal buf() As Byte, ByVal count As IntPtr) As IntPtr
+        <DllImport("libc", EntryPoint:="read", SetLastError:=True)> Private Shared Function read(ByVal fd As Integer, ByVal buf() As Byte, ByVal count As IntPtr) As IntPtr
         End Function
-        <DllImport("libc", SetLastError:=True)> Private Shared Function write(ByVal fd As Integer, ByVal buf() As Byte, ByVal count As IntPtr) As IntPtr
+        <DllImport("libc", EntryPoint:="write", SetLastError:=True)> Private Shared Function write(ByVal fd As Integer, ByVal buf() As Byte, ByVal count As IntPtr) As IntPtr
         End Function
-        <DllImport("libc")> Private Shared Function close(ByVal fd As Integer) As Integer
+        <DllImport("libc", EntryPoint:="close")> Private Shared Function close(ByVal fd As Integer) As Integer
         End Function
         <DllImport("libc")> Private Shared Function tcflush(ByVal fd As Integer, ByVal queue As Integer) As Integer
         End Function

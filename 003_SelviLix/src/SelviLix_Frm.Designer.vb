@@ -750,7 +750,7 @@ Partial Class SelviLix_Frm
         'TableLayoutPanel11
         '
         resources.ApplyResources(Me.TableLayoutPanel11, "TableLayoutPanel11")
-        Me.TableLayoutPanel11.Controls.Add(Me.TableLayoutPanel16, 0, 1)
+        Me.TableLayoutPanel11.Controls.Add(Me.TableLayoutPanel16, 1, 1)
         Me.TableLayoutPanel11.Controls.Add(Me.TableLayoutPanel15, 1, 0)
         Me.TableLayoutPanel11.Controls.Add(Me.cmdTimeThreshMSet, 2, 1)
         Me.TableLayoutPanel11.Controls.Add(Me.cmdTimeThreshPSet, 2, 0)
@@ -936,7 +936,7 @@ Partial Class SelviLix_Frm
         '
         resources.ApplyResources(Me.TableLayoutPanel7, "TableLayoutPanel7")
         Me.TableLayoutPanel7.Controls.Add(Me.cmdPulseRateAuto, 0, 1)
-        Me.TableLayoutPanel7.Controls.Add(Me.cmdPulseRateIndep, 0, 1)
+        Me.TableLayoutPanel7.Controls.Add(Me.cmdPulseRateIndep, 1, 1)
         Me.TableLayoutPanel7.Controls.Add(Me.cmdModeCW, 0, 2)
         Me.TableLayoutPanel7.Controls.Add(Me.cmdModePulse, 1, 2)
         Me.TableLayoutPanel7.Controls.Add(Me.cmdModeSleep, 1, 0)
@@ -1099,7 +1099,7 @@ Partial Class SelviLix_Frm
         'tlpOutput
         '
         resources.ApplyResources(Me.tlpOutput, "tlpOutput")
-        Me.tlpOutput.Controls.Add(Me.TableLayoutPanel34, 0, 0)
+        Me.tlpOutput.Controls.Add(Me.TableLayoutPanel34, 1, 0)
         Me.tlpOutput.Controls.Add(Me.TableLayoutPanel32, 0, 0)
         Me.tlpOutput.Controls.Add(Me.cmdDumpUART, 2, 0)
         Me.tlpOutput.Name = "tlpOutput"
@@ -1132,8 +1132,8 @@ Partial Class SelviLix_Frm
         'TableLayoutPanel33
         '
         resources.ApplyResources(Me.TableLayoutPanel33, "TableLayoutPanel33")
-        Me.TableLayoutPanel33.Controls.Add(Me.cmdOutputRaw, 0, 0)
-        Me.TableLayoutPanel33.Controls.Add(Me.cmdOutputSigProc, 0, 0)
+        Me.TableLayoutPanel33.Controls.Add(Me.cmdOutputRaw, 2, 0)
+        Me.TableLayoutPanel33.Controls.Add(Me.cmdOutputSigProc, 1, 0)
         Me.TableLayoutPanel33.Controls.Add(Me.cmdOutputDetect, 0, 0)
         Me.TableLayoutPanel33.Name = "TableLayoutPanel33"
         '
@@ -1339,7 +1339,7 @@ Partial Class SelviLix_Frm
         resources.ApplyResources(Me.TableLayoutPanel40, "TableLayoutPanel40")
         Me.TableLayoutPanel40.Controls.Add(Me.cmbMaxFreqRaw, 4, 0)
         Me.TableLayoutPanel40.Controls.Add(Me.Label18, 3, 0)
-        Me.TableLayoutPanel40.Controls.Add(Me.cmbYScaleFFTRaw, 0, 0)
+        Me.TableLayoutPanel40.Controls.Add(Me.cmbYScaleFFTRaw, 1, 0)
         Me.TableLayoutPanel40.Controls.Add(Me.Label20, 0, 0)
         Me.TableLayoutPanel40.Controls.Add(Me.cbAutoScaleFFTRaw, 2, 0)
         Me.TableLayoutPanel40.Name = "TableLayoutPanel40"
@@ -1431,7 +1431,7 @@ Partial Class SelviLix_Frm
         Me.TableLayoutPanel41.Controls.Add(Me.txtVtRMSQ, 9, 0)
         Me.TableLayoutPanel41.Controls.Add(Me.txtDataRate, 14, 0)
         Me.TableLayoutPanel41.Controls.Add(Me.Label30, 13, 0)
-        Me.TableLayoutPanel41.Controls.Add(Me.cmbYScaleVtRaw, 0, 0)
+        Me.TableLayoutPanel41.Controls.Add(Me.cmbYScaleVtRaw, 1, 0)
         Me.TableLayoutPanel41.Controls.Add(Me.Label21, 0, 0)
         Me.TableLayoutPanel41.Controls.Add(Me.cbAutoScaleVtRaw, 2, 0)
         Me.TableLayoutPanel41.Name = "TableLayoutPanel41"
