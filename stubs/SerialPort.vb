@@ -39,7 +39,31 @@ Namespace IO.Ports
         Public Property WriteBufferSize As Integer
         Public Property WriteTimeout As Integer = InfiniteTimeout
 
-        Public Event DataReceived As Global.System.IO.Ports.SerialDataReceivedEventHandler
+        Private Handlers As Global.System.IO.Ports.SerialDataReceivedEventHandler
+        Private ReadOnly Gate As New Object
+
+        ''' <summary>
+        ''' Raised on the reading thread while bytes wait. A handler is removed only between two
+        ''' calls, so once RemoveHandler returns the handler is not running and the caller is the
+        ''' only reader.
+        ''' </summary>
+        Public Custom Event DataReceived As Global.System.IO.Ports.SerialDataReceivedEventHandler
+            AddHandler(ByVal value As Global.System.IO.Ports.SerialDataReceivedEventHandler)
+                SyncLock Gate
+                    Handlers = CType([Delegate].Combine(Handlers, value), Global.System.IO.Ports.SerialDataReceivedEventHandler)
+                End SyncLock
+            End AddHandler
+            RemoveHandler(ByVal value As Global.System.IO.Ports.SerialDataReceivedEventHandler)
+                SyncLock Gate
+                    Handlers = CType([Delegate].Remove(Handlers, value), Global.System.IO.Ports.SerialDataReceivedEventHandler)
+                End SyncLock
+            End RemoveHandler
+            RaiseEvent(ByVal sender As Object, ByVal e As Global.System.IO.Ports.SerialDataReceivedEventArgs)
+                SyncLock Gate
+                    If Handlers IsNot Nothing Then Handlers(sender, e)
+                End SyncLock
+            End RaiseEvent
+        End Event
 
         Private ReadOnly PortName As String, BaudRate As Integer, PortParity As Parity, DataBits As Integer
         Private Fd As Integer = -1

@@ -71,7 +71,7 @@ Public Class R4266Device
 
     ''' <summary>Distance of the target in cm at time t in seconds.</summary>
     Private Shared Function Distance(ByVal t As Double) As Double
-        Return 300 + 200 * Math.Sin(2 * Math.PI * t / TargetPeriod)
+        Return 300 + 20 * Math.Sin(2 * Math.PI * t / TargetPeriod)
     End Function
 
     ''' <summary>0 none, 1 approaching, 2 leaving: the target's motion, none near its turning points.</summary>
