@@ -23,6 +23,7 @@ Public Class R4266Device
     Private Worker As Thread
     Private Running As Boolean
     Private ReadOnly Rnd As New Random()
+    Private ReadOnly Injected As New List(Of Byte)
 
     Public Sub New(ByVal LinkPath As String)
         Me.LinkPath = LinkPath
@@ -67,6 +68,13 @@ Public Class R4266Device
         unlink(LinkPath)
         close(Slave)
         close(Master)
+    End Sub
+
+    ''' <summary>Sends these bytes as they are, among the module's own frames: for tests of what the program does with them.</summary>
+    Public Sub Inject(ByVal ParamArray Data() As Byte)
+        SyncLock Injected
+            Injected.AddRange(Data)
+        End SyncLock
     End Sub
 
     ''' <summary>Distance of the target in cm at time t in seconds.</summary>
@@ -136,6 +144,10 @@ Public Class R4266Device
                 State = now
                 If OutputMode = 0 Then frames.AddRange({&H80, State})
             End If
+            SyncLock Injected
+                frames.AddRange(Injected)
+                Injected.Clear()
+            End SyncLock
             Send(frames.ToArray())
             Thread.Sleep(5)
         Loop
