@@ -12,6 +12,7 @@ Public Class DeviceFixture
     Public Const Link As String = "/dev/ttyUSB9"
     Public ReadOnly Device As New R4266Device(Link)
     Public Form As SelviLix_Frm
+    Private ReadOnly Pending As New Queue(Of Action)
 
     ''' <summary>Where Ini.PathIni() points, without the backslash that MONO_IOMAP maps.</summary>
     Public Shared ReadOnly IniPath As String = Path.ChangeExtension(Application.ExecutablePath, ".ini")
@@ -22,6 +23,9 @@ Public Class DeviceFixture
         Dim shown As New ManualResetEvent(False)
         Dim ui As New Thread(Sub()
                                  Form = SelviLix.My.MyProject.Forms.SelviLix_Frm
+                                 Dim pump As New Windows.Forms.Timer With {.Interval = 10}
+                                 AddHandler pump.Tick, AddressOf RunPending
+                                 pump.Start()
                                  AddHandler Form.Shown, Sub() shown.Set()
                                  Application.Run(Form)
                              End Sub) With {.IsBackground = True}
@@ -32,15 +36,47 @@ Public Class DeviceFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Device.Stop()
+        File.Delete(IniPath)
     End Sub
 
-    ''' <summary>Runs f on the window's thread.</summary>
+    ''' <summary>
+    ''' Runs f on the window's thread. A timer there runs what is asked, since its ticks go on in a
+    ''' modal dialog's loop too.
+    ''' </summary>
     Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
-        Return CType(Form.Invoke(f), T)
+        Dim result As T, failure As Exception = Nothing
+        Dim done As New ManualResetEvent(False)
+        SyncLock Pending
+            Pending.Enqueue(Sub()
+                                Try
+                                    result = f()
+                                Catch ex As Exception
+                                    failure = ex
+                                End Try
+                                done.Set()
+                            End Sub)
+        End SyncLock
+        If Not done.WaitOne(60000) Then Throw New TimeoutException("the window's thread did not answer")
+        If failure IsNot Nothing Then Throw New TargetInvocationException(failure)
+        Return result
     End Function
 
     Public Sub Ui(ByVal a As Action)
-        Form.Invoke(a)
+        Ui(Function()
+               a()
+               Return True
+           End Function)
+    End Sub
+
+    Private Sub RunPending(ByVal sender As Object, ByVal e As EventArgs)
+        Do
+            Dim a As Action
+            SyncLock Pending
+                If Pending.Count = 0 Then Exit Do
+                a = Pending.Dequeue()
+            End SyncLock
+            a()
+        Loop
     End Sub
 
     Public Shared Function WaitUntil(ByVal Condition As Func(Of Boolean), Optional ByVal TimeOutmsec As Integer = 5000) As Boolean
@@ -68,7 +104,15 @@ Public Class DeviceFixture
 
     ''' <summary>Clicks a button whose handler opens a modal window, and returns that window once it shows.</summary>
     Public Function ClickToModal(ByVal Button As Button, ByVal TypeName As String) As Form
-        Form.BeginInvoke(New Action(Sub() Button.PerformClick()))
+        ' The click runs from a timer of its own, so that the pump goes on during the dialog.
+        Ui(Sub()
+               Dim once As New Windows.Forms.Timer With {.Interval = 1}
+               AddHandler once.Tick, Sub()
+                                         once.Stop()
+                                         Button.PerformClick()
+                                     End Sub
+               once.Start()
+           End Sub)
         Dim found As Form = Nothing
         Assert.True(WaitUntil(Function()
                                   found = Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = TypeName))
@@ -80,7 +124,7 @@ Public Class DeviceFixture
     ''' <summary>Answers a file dialog with a path, as a user types it and presses Save or Open.</summary>
     Public Sub AnswerFileDialog(ByVal Dialog As Form, ByVal PathName As String)
         Ui(Sub()
-               Dialog.Controls.OfType(Of ComboBox).Where(Function(c) c.GetType() Is GetType(ComboBox)).ElementAt(1).Text = PathName
+               Dialog.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = PathName
                Dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
            End Sub)
     End Sub
