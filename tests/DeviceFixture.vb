@@ -12,6 +12,8 @@ Public Class DeviceFixture
     Public Const Link As String = "/dev/ttyUSB9"
     Public ReadOnly Device As New R4266Device(Link)
     Public Form As SelviLix_Frm
+    ''' <summary>What the window showed when it first came up: model, maximum range, data length, tab pages.</summary>
+    Public AtStart As (String, String, String, Integer)
     Private ReadOnly Pending As New Queue(Of Action)
 
     ''' <summary>Where Ini.PathIni() points, without the backslash that MONO_IOMAP maps.</summary>
@@ -26,7 +28,10 @@ Public Class DeviceFixture
                                  Dim pump As New Windows.Forms.Timer With {.Interval = 10}
                                  AddHandler pump.Tick, AddressOf RunPending
                                  pump.Start()
-                                 AddHandler Form.Shown, Sub() shown.Set()
+                                 AddHandler Form.Shown, Sub()
+                                                            AtStart = (Form.cmbModel.Text, Form.lblRangeMax.Text, Form.cmbDataLengthRaw.Text, Form.tab1.TabPages.Count)
+                                                            shown.Set()
+                                                        End Sub
                                  Application.Run(Form)
                              End Sub) With {.IsBackground = True}
         ui.SetApartmentState(ApartmentState.STA)
@@ -102,9 +107,11 @@ Public Class DeviceFixture
            End Sub)
     End Sub
 
-    ''' <summary>Clicks a button whose handler opens a modal window, and returns that window once it shows.</summary>
-    Public Function ClickToModal(ByVal Button As Button, ByVal TypeName As String) As Form
-        ' The click runs from a timer of its own, so that the pump goes on during the dialog.
+    ''' <summary>
+    ''' Clicks a button from a timer of its own and returns at once, so that the test can act while
+    ''' the click's handler runs its loop or a modal dialog.
+    ''' </summary>
+    Public Sub ClickLater(ByVal Button As Button)
         Ui(Sub()
                Dim once As New Windows.Forms.Timer With {.Interval = 1}
                AddHandler once.Tick, Sub()
@@ -113,6 +120,10 @@ Public Class DeviceFixture
                                      End Sub
                once.Start()
            End Sub)
+    End Sub
+
+    ''' <summary>Waits for a modal window of that type, a file dialog or a message box, to show.</summary>
+    Public Function WaitModal(ByVal TypeName As String) As Form
         Dim found As Form = Nothing
         Assert.True(WaitUntil(Function()
                                   found = Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = TypeName))
@@ -121,12 +132,20 @@ Public Class DeviceFixture
         Return found
     End Function
 
+    Public Function ClickToModal(ByVal Button As Button, ByVal TypeName As String) As Form
+        ClickLater(Button)
+        Return WaitModal(TypeName)
+    End Function
+
     ''' <summary>Answers a file dialog with a path, as a user types it and presses Save or Open.</summary>
     Public Sub AnswerFileDialog(ByVal Dialog As Form, ByVal PathName As String)
-        Ui(Sub()
-               Dialog.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = PathName
-               Dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-           End Sub)
+        Dim ok As Button = Ui(Function()
+                                  Dialog.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = PathName
+                                  Return Dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open")
+                              End Function)
+        ClickLater(ok)
+        Assert.True(WaitUntil(Function() Not Ui(Function() Application.OpenForms.Cast(Of Form).Contains(Dialog))),
+                    "the file dialog stayed: " & String.Join(", ", Ui(Function() Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & " " & f.Text).ToArray())))
     End Sub
 
     ''' <summary>Reads a message box's text and presses its OK button.</summary>

@@ -17,9 +17,7 @@ Public Class MainWindowTests
     Public Sub StartAppliesTheIniBesideTheExecutable()
         ' The fixture's INI asks for the hidden mode, Extend and a model.
         Assert.True(Fx.Ui(Function() F.Visible AndAlso F.Text.EndsWith("E")))
-        Assert.Equal(2, Fx.Ui(Function() F.tab1.TabPages.Count))
-        Assert.Equal("14m", Fx.Ui(Function() F.lblRangeMax.Text))
-        Assert.Equal(1024, Fx.Ui(Function() CInt(F.cmbDataLengthRaw.Text)))
+        Assert.Equal(("14m type", "14m", "1024", 2), Fx.AtStart)
         Fx.Connect(0)
         Assert.True(Fx.Ui(Function() F.tabExtend.Visible AndAlso F.cmdOutputRawLeft.Visible AndAlso F.cmbBaudRate.Visible))
         Fx.Disconnect()

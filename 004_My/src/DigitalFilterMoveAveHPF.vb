@@ -15,8 +15,8 @@ Public Class DigitalFilterMoveAveHPF
  ''' <param name="NewValue">フィルタをかけたい新しいデータ</param>
  Public Function Filter(ByVal NewValue As Double) As Double
   Dim AveData As Double = MoveAve(NewValue)
-  ' Input minus its moving average. A constant input gives 0 once the buffer is full, e.g. 5 − 5.
-  Return (NewValue - AveData)
+  ' Input minus its moving average, times Gain. A constant input gives 0 once the buffer is full, e.g. 5 − 5.
+  Return (NewValue - AveData) * Gain
  End Function
 #End Region
 End Class

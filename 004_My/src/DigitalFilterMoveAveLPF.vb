@@ -17,7 +17,7 @@ Public Class DigitalFilterMoveAveLPF
   ' Until AveNum samples have arrived, unfilled slots count as zero, so early outputs are pulled
   ' toward 0.
   Dim LPF As Double = MoveAve(NewValue)
-  Return LPF
+  Return LPF * Gain
  End Function
 #End Region
 End Class

@@ -5,7 +5,7 @@ Public Structure Complex
     ''' <summary>複素数の虚数部</summary>
     Public Im As Double
     ''' <summary>複素数の虚数単位i</summary>
-    Public Shared ReadOnly I As Complex
+    Public Shared ReadOnly I As Complex = New Complex(0, 1)
     ''' <summary>ReVal+(ImVal)i</summary>
     Public Sub New(ByVal ReVal As Double, ByVal ImVal As Double)
         Re = ReVal
@@ -406,8 +406,7 @@ Public Module FFT
         ' step2 = span/n, so the n points start at the first X and stop one step short of the
         ' last. step1 is the frequency spacing written to column 0. For span 2 and n = 8: step2 =
         ' 0.25 and step1 = 7/16.
-        Dim step1 As Double = 1 / (XData.Last - XData.First) * (n - 1) / n
-        Dim step2 As Double = (XData.Last - XData.First) / n
+        Dim step1, step2 As Double
         Dim ret2(n - 1, 1) As Complex
         Dim ret(n - 1) As Complex
         Dim sorted As Boolean = False
@@ -439,6 +438,9 @@ Public Module FFT
         End If
 
         '等間隔に補間
+        ' The span is taken from the sorted copy, whose ends are the smallest and largest X.
+        step1 = 1 / (XDataS.Last - XDataS.First) * (n - 1) / n
+        step2 = (XDataS.Last - XDataS.First) / n
         x = XDataS.First
         For i = 0 To n - 1
             ret2(i, 0) = i * step1
