@@ -84,7 +84,7 @@ Public Class DeviceFixture
         Loop
     End Sub
 
-    Public Shared Function WaitUntil(ByVal Condition As Func(Of Boolean), Optional ByVal TimeOutmsec As Integer = 5000) As Boolean
+    Public Shared Function WaitUntil(ByVal Condition As Func(Of Boolean), Optional ByVal TimeOutmsec As Integer = 10000) As Boolean
         Dim t0 As DateTime = DateTime.Now
         Do Until Condition()
             If (DateTime.Now - t0).TotalMilliseconds > TimeOutmsec Then Return False

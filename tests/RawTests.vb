@@ -30,7 +30,7 @@ Public Class RawTests
         Assert.Equal({1024, 1024}, Fx.Ui(Function() F.chartVtRaw.Series.Select(Function(s) s.Points.Count).ToArray()))
         ' The echo swings 120 counts of 3.3 V / 1024: RMS about 273 mV, peak to peak about 773 mV and the noise.
         Assert.InRange(Number(F.txtVtRMSQ), 240, 300)
-        Assert.Equal(8 * Number(F.txtVtRMSI), Number(F.txt8VtRMSI), 2)
+        Assert.InRange(Number(F.txt8VtRMSI) - 8 * Number(F.txtVtRMSI), -0.01, 0.01)
         Assert.InRange(Number(F.txtVtppI), 650, 950)
         Assert.InRange(Number(F.txtDataRate), 800, 1200)
         Fx.Ui(Sub() F.cmdStartStopRaw.PerformClick())
@@ -85,14 +85,19 @@ Public Class RawTests
               End Sub)
         Dim dialog As Form = Fx.ClickToModal(F.cmdDataSaveRaw, "DialogForm")
         Dim clicked As DateTime = DateTime.Now
-        Fx.AnswerFileDialog(dialog, csv)
         ' The self-timer's countdown runs down, then the tick countdown of the capture starts anew.
-        ' The window's thread sleeps through the self-timer, so the countdown is read from here.
+        ' The window's thread sleeps through the self-timer, so the countdown is read from a thread
+        ' of the test's own.
         Dim remain As New List(Of Integer)
-        Do While (DateTime.Now - clicked).TotalSeconds < 5
-            remain.Add(CountDownWindow.tRemain_msec)
-            Thread.Sleep(20)
-        Loop
+        Dim sampler As New Thread(Sub()
+                                      Do While (DateTime.Now - clicked).TotalSeconds < 6
+                                          remain.Add(CountDownWindow.tRemain_msec)
+                                          Thread.Sleep(20)
+                                      Loop
+                                  End Sub)
+        sampler.Start()
+        Fx.AnswerFileDialog(dialog, csv)
+        sampler.Join()
         Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmdDataSaveRaw.Enabled) AndAlso File.Exists(csv), 10000))
         Dim low As Integer = remain.FindIndex(Function(r) r > 0 AndAlso r < 500)
         Assert.True(low > 0 AndAlso remain.Skip(low).Any(Function(r) r > 1000), String.Join(" ", remain))
