@@ -96,6 +96,10 @@ Public Class R4266Device
         Return {Clamp(512 + amp * Math.Cos(phase) + Noise()), Clamp(512 + amp * Math.Sin(phase) + Noise())}
     End Function
 
+    ''' <summary>
+    ''' Gaussian noise of 4 counts from the stand-in's own generator: MathX.GaussNoise shares one
+    ''' Random among all its callers, and the tests call it from other threads while this runs.
+    ''' </summary>
     Private Function Noise() As Double
         Return 4 * Math.Sqrt(-2 * Math.Log(1 - Rnd.NextDouble())) * Math.Cos(2 * Math.PI * Rnd.NextDouble())
     End Function
