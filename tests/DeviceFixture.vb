@@ -73,7 +73,17 @@ Public Class DeviceFixture
            End Function)
     End Sub
 
+    ''' <summary>
+    ''' Whether the window's display tick is running: it calls DoEvents between reading a frame of
+    ''' Comm's list and removing it, so a connect done in there would swap Comm under it. What the
+    ''' tests ask waits for the tick to end.
+    ''' </summary>
+    Private Shared Function InDisplayTick() As Boolean
+        Return New StackTrace().GetFrames().Any(Function(f) f.GetMethod() IsNot Nothing AndAlso f.GetMethod().Name = "timDispUpdate_Tick")
+    End Function
+
     Private Sub RunPending(ByVal sender As Object, ByVal e As EventArgs)
+        If InDisplayTick() Then Exit Sub
         Do
             Dim a As Action
             SyncLock Pending
@@ -115,6 +125,7 @@ Public Class DeviceFixture
         Ui(Sub()
                Dim once As New Windows.Forms.Timer With {.Interval = 1}
                AddHandler once.Tick, Sub()
+                                         If InDisplayTick() Then Exit Sub
                                          once.Stop()
                                          Button.PerformClick()
                                      End Sub

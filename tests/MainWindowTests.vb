@@ -141,7 +141,8 @@ Public Class MainWindowTests
         File.WriteAllText(dump, "")
         Fx.Connect(0)
         Fx.AnswerFileDialog(Fx.ClickToModal(F.cmdDumpUART, "DialogForm"), dump)
-        Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmdDumpUART.ForeColor = Color.Red)))
+        ' The button is red from the start; the dump has begun once its text says End.
+        Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmdDumpUART.Text.EndsWith("End"))))
         Fx.Ui(Sub()
                   F.cmdSoftVer.PerformClick()
                   F.cmdVddQuery.PerformClick()
