@@ -114,6 +114,8 @@ Public Class RawTests
         If Directory.Exists(folder) Then Directory.Delete(folder, True)
         Fx.AnswerFileDialog(Fx.ClickToModal(F.cmdDataSaveRawMulti, "DialogForm"), summary)
         Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmdDataSaveRawMulti.ForeColor = Color.Red)))
+        ' The button turns red before the loop starts; its first capture makes the folder.
+        Assert.True(DeviceFixture.WaitUntil(Function() Directory.Exists(folder)))
         ' A second click ends the series once the running 60 s capture is written.
         Fx.Ui(Sub() F.cmdDataSaveRawMulti.PerformClick())
         Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmdDataSaveRawMulti.ForeColor = Color.Black), 90000))
