@@ -83,11 +83,10 @@ Public Class DeviceFixture
     End Function
 
     Private Sub RunPending(ByVal sender As Object, ByVal e As EventArgs)
-        If InDisplayTick() Then Exit Sub
         Do
             Dim a As Action
             SyncLock Pending
-                If Pending.Count = 0 Then Exit Do
+                If Pending.Count = 0 OrElse InDisplayTick() Then Exit Do
                 a = Pending.Dequeue()
             End SyncLock
             a()
