@@ -270,12 +270,12 @@ Partial Public Class SelviLix_Frm
         End If
         Select Case OutputMode
             Case R4266Comm.R4266OutputMode.Detect
+                InitDetectGraph()
                 ' Added to the history directly, not through SendCmd, so this entry is not written
                 ' to the dump file.
                 UpdatetxtSendReceive("F1 00", "")
                 lblOutput.Text = If(Isja, "接近離反", "Detection")
                 lblOutputModeBig.Text = If(Isja, "接近離反", "Detection")
-                InitDetectGraph()
                 tab1.SelectTab(tpDetect)
             Case R4266Comm.R4266OutputMode.Raw
                 UpdatetxtSendReceive("F1 02", "")
