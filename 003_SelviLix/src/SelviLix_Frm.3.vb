@@ -91,7 +91,7 @@ Partial Public Class SelviLix_Frm
 
     Private Sub txtSend_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSend.SizeChanged
         '送受信テキストボックスの行数をセット
-        txtLineNum = CInt(Int(txtSend.Height / ((txtSend.Font.SizeInPoints / 72) * txtSend.CreateGraphics.DpiY) - 0.5))
+        txtLineNum = CInt(Int(txtSend.Height / txtSend.Font.Height - 0.5))
         '行数が0以下の場合は無視
         If 0 < txtLineNum Then
             ' ReDim Preserve keeps the existing entries up to the new size. A count of zero or
