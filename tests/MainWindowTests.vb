@@ -26,13 +26,15 @@ Public Class MainWindowTests
     <Fact>
     Public Sub StartWithoutTheHiddenModeRemovesTheRawTab()
         File.WriteAllLines(DeviceFixture.IniPath, {"Model,7m type"})
-        Dim pages As Integer = Fx.Ui(Function()
-                                         Dim other As New SelviLix_Frm()
-                                         other.Show()
-                                         other.Hide()
-                                         Return other.tab1.TabPages.Count
-                                     End Function)
-        Assert.Equal(1, pages)
+        Dim shown = Fx.Ui(Function()
+                              Dim other As New SelviLix_Frm()
+                              other.Show()
+                              Dim pagesAndSigProc = (other.tab1.TabPages.Count, other.cmdOutputSigProcLeft.Visible)
+                              other.Hide()
+                              Return pagesAndSigProc
+                          End Function)
+        ' The normal mode offers no output-mode button.
+        Assert.Equal((1, False), shown)
     End Sub
 
     <Fact>
@@ -101,6 +103,10 @@ Public Class MainWindowTests
             End If
         Next
         Assert.Contains("f0 12", Fx.Ui(Function() F.txtReceive.Text))
+        ' Both histories fit their boxes, so the newest line, at the bottom, is in sight.
+        For Each box In {F.txtSend, F.txtReceive}
+            Assert.True(Fx.Ui(Function() box.Lines.Length * box.Font.Height <= box.ClientSize.Height), box.Name & " runs below its edge")
+        Next
         Fx.Disconnect()
     End Sub
 
@@ -126,13 +132,41 @@ Public Class MainWindowTests
         Fx.Ui(Sub() F.cmdOutputRaw.PerformClick())
         Assert.Equal(2, Fx.Device.OutputMode)
         Assert.True(Fx.Ui(Function() F.tab1.SelectedTab Is F.tpRaw AndAlso F.lblOutput.Text = "AD Raw"))
-        Fx.Ui(Sub() F.cmdOutputSigProcLeft.PerformClick())
+        ' The SigProc button sits under Output mode, on the Detect tab.
+        Fx.Ui(Sub()
+                  F.cmdOutputDetectLeft.PerformClick()
+                  F.cmdOutputSigProc.PerformClick()
+              End Sub)
         Assert.Equal(1, Fx.Device.OutputMode)
         Fx.Ui(Sub() F.cmdOutputRawLeft.PerformClick())
         Fx.Ui(Sub() F.cmdOutputDetectLeft.PerformClick())
         Assert.Equal(0, Fx.Device.OutputMode)
         Assert.True(Fx.Ui(Function() F.tab1.SelectedTab Is F.tpDetect AndAlso F.lblOutputModeBig.Text = "Detection"))
         Fx.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub DetectionAfterAConnectInRawOutputShowsDetections()
+        ' A fresh window has drawn no detect chart yet.
+        Fx.Disconnect()
+        File.WriteAllLines(DeviceFixture.IniPath, {"HiddenCmd,True"})
+        Fx.Device.OutputMode = 2
+        Dim other As SelviLix_Frm = Fx.Ui(Function()
+                                              Dim w As New SelviLix_Frm()
+                                              w.Show()
+                                              w.cmbSerialPort.SelectedItem = DeviceFixture.Link
+                                              w.cmdConnect.PerformClick()
+                                              Return w
+                                          End Function)
+        Assert.True(Fx.Ui(Function() other.tab1.SelectedTab Is other.tpRaw))
+        Fx.Ui(Sub() other.cmdOutputDetectLeft.PerformClick())
+        Assert.Equal(0, Fx.Device.OutputMode)
+        Assert.True(Fx.Ui(Function() other.tab1.SelectedTab Is other.tpDetect))
+        Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() other.lblDetectBig.Text <> "None"), 8000))
+        Fx.Ui(Sub()
+                  other.cmdConnect.PerformClick()
+                  other.Hide()
+              End Sub)
     End Sub
 
     <Fact>
