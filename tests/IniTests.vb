@@ -17,15 +17,16 @@ Public Class IniTests
         Dim tb As New TextBox With {.Text = "abc"}, cb As New CheckBox With {.Checked = True}
         Dim cmb As New ComboBox(), tr As New TrackBar With {.Maximum = 20, .Value = 12}
         cmb.Items.AddRange({"one", "two", "three"})
-        Dim written As New Ini("S", s, "N", n, "D", d, "B", b, "Tb", tb, "Cb", cb, "Cmb", cmb, "Tr", tr)
+        Dim written As New Ini("S", s, "N", n, "D", d, "B", b, "Tb", tb, "Cb", cb, "Cmb", cmb, "Tr", tr, "I", 3, "F", 1.5)
         cmb.SelectedIndex = 2
         written.WriteIni()
 
         Dim s2 As New StringIni With {.Value = ""}, n2 As New IntIni, d2 As New DoubleIni, b2 As New BoolIni
         Dim tb2 As New TextBox, cb2 As New CheckBox, cmb2 As New ComboBox(), tr2 As New TrackBar With {.Maximum = 20}
         cmb2.Items.AddRange({"one", "two", "three"})
-        Dim read As New Ini("S", s2, "N", n2, "D", d2, "B", b2, "Tb", tb2, "Cb", cb2, "Cmb", cmb2, "Tr", tr2)
+        Dim read As New Ini("S", s2, "N", n2, "D", d2, "B", b2, "Tb", tb2, "Cb", cb2, "Cmb", cmb2, "Tr", tr2, "I", 0, "F", 0.0)
         read.ReadIni()
+        Assert.Equal(New Object() {3, 1.5}, {read.Items(8).Item, read.Items(9).Item})
         Assert.Equal(("dir/a", 7, 2.5, True), (s2.Value, n2.Value, d2.Value, b2.Value))
         Assert.Equal(("abc", True, "three", 12), (tb2.Text, cb2.Checked, cmb2.Text, tr2.Value))
     End Sub
@@ -58,14 +59,7 @@ Public Class IniTests
         Assert.Throws(Of ApplicationException)(Function() New Ini("A", Nothing))
         Dim unsupported As New Ini("L", New Label())
         File.WriteAllLines(PathIni, {"L,x"})
-        ' ReadIni and WriteIni leave the file open when they throw; collecting frees it again.
-        Dim release = Sub()
-                          GC.Collect()
-                          GC.WaitForPendingFinalizers()
-                      End Sub
         Assert.Throws(Of ApplicationException)(Sub() unsupported.ReadIni())
-        release()
         Assert.Throws(Of ApplicationException)(Sub() unsupported.WriteIni())
-        release()
     End Sub
 End Class

@@ -91,27 +91,29 @@ public class Ini
 
 	   	System.IO.StreamReader cFileIn = new System.IO.StreamReader(PathIni(), System.Text.Encoding.GetEncoding("shift-jis"));
 
-		while (true)
-		{
-			str = cFileIn.ReadLine();
-			if (str == null)
+		try {
+			while (true)
 			{
-				break;
-			}
-			// A line splits at every comma and only the first two fields are used, so a saved
-			// string holding a comma comes back cut at that comma.
-			string[] strList = str.Split(',');
-			if ( strList.Length >= 2)
-			{
-				for ( k = 0; k <= Items.Length - 1; k++){
-					// Every item is checked against every line, so if a name appears twice in the
-					// file the later line wins.
-					Items[k].SetValueWithChkName(strList[0], strList[1]);
+				str = cFileIn.ReadLine();
+				if (str == null)
+				{
+					break;
+				}
+				// A line splits at every comma and only the first two fields are used, so a saved
+				// string holding a comma comes back cut at that comma.
+				string[] strList = str.Split(',');
+				if ( strList.Length >= 2)
+				{
+					for ( k = 0; k <= Items.Length - 1; k++){
+						// Every item is checked against every line, so if a name appears twice in the
+						// file the later line wins.
+						Items[k].SetValueWithChkName(strList[0], strList[1]);
+					}
 				}
 			}
+		} finally {
+			cFileIn.Close();
 		}
-
-		cFileIn.Close();
 	}
 
 	// INIファイルの内容を書き込む
@@ -119,10 +121,13 @@ public class Ini
 	{
     int k;
 		StreamWriter fso = new StreamWriter(PathIni(), false, System.Text.Encoding.GetEncoding("shift-jis"));
-		for ( k = 0; k <= Items.Length - 1 ; k++) {
-				fso.WriteLine(Items[k].ToString());
+		try {
+			for ( k = 0; k <= Items.Length - 1 ; k++) {
+					fso.WriteLine(Items[k].ToString());
+			}
+		} finally {
+			fso.Close();
 		}
-		fso.Close();
 	}
 	// INIファイルのパスを絶対パス名で返す
 	public string PathIni()
@@ -244,6 +249,9 @@ public class Ini
 					return Name + "," + Item.ToString();
 
 				case var case2 when case2.Equals(typeof(DoubleIni)):
+					return Name + "," + Item.ToString();
+
+				case var case3 when case3.Equals(typeof(int)) || case3.Equals(typeof(double)):
 					return Name + "," + Item.ToString();
 
 				case var case4 when case4.Equals(typeof(BoolIni)):
