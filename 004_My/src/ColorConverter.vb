@@ -23,7 +23,7 @@ Public Class ColorConverter
    b = HSV.V * (1 - HSV.S) / 1
    c = HSV.V * (1 - HSV.S * (H2) / 360) / 1
    d = HSV.V * (1 - HSV.S * (360 - (H2)) / 360) / 1
-   i = Int(H6 / (360 / 1))
+   i = Int(H6 / (360 / 1)) Mod 6
 
    Select Case i
     Case 0

@@ -572,6 +572,7 @@ Public Module FFT
         ' because RawFFT already divides by N, so RawIFFT(RawFFT(v)) returns v up to rounding.
         ' Vfa's length must be a power of two.
         FFT(0) = oRe(0)
+        ImPart(0) = oIm(0)
 
         For i = 1 To UBound(Vfa)
             FFT(i) = oRe(UBound(oRe) - i + 1)

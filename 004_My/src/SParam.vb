@@ -27,51 +27,59 @@ Public Class SParam
   Dim Lis As New List(Of Double())
   Dim S2Pval() As Double, Spt() As String, Spt2 As List(Of String)
   Dim SR As New StreamReader(PathS2P, System.Text.Encoding.GetEncoding("shift-jis"))
-  Do
-   Lines = SR.ReadLine
-   If IsNothing(Lines) Then Exit Do
-   Line = Lines.Trim
-   ' Lines starting with ! are comments. Only lines of exactly nine tokens become data, so a data
-   ' line with a trailing comment is skipped.
-   If Line <> "" AndAlso Not Line.Substring(0, 1) = "!" Then
-    Spt = Line.Split(" "c, vbTab.ToCharArray()(0))
-    Spt2 = New List(Of String)
-    For I = 0 To UBound(Spt)
-     If Not Spt(I) = "" Then Spt2.Add(Spt(I))
-    Next I
-    If Line.Substring(0, 1) = "#" Then
-     ' On the option line, token 1 is the unit and token 3 the format. An unknown unit keeps the
-     ' previous FreqCoef, and the R value is not read.
-     Dim U As String = Spt2(1).ToUpper
-     If U = "HZ" Then
-      FreqUnit = enFreqUnit.Hz : FreqCoef = 1.0#
-     ElseIf U = "KHZ" Then
-      FreqUnit = enFreqUnit.kHz : FreqCoef = 1000.0#
-     ElseIf U = "MHZ" Then
-      FreqUnit = enFreqUnit.MHz : FreqCoef = 1000000.0#
-     ElseIf U = "GHZ" Then
-      FreqUnit = enFreqUnit.GHz : FreqCoef = 1000000000.0#
-     End If
-     Dim F As String = Spt2(3).ToUpper
-     If F = "MA" Then
-      S2PFormat = enS2PFormat.MA
-     ElseIf F = "DB" Then
-      S2PFormat = enS2PFormat.DB
-     ElseIf F = "RI" Then
-      S2PFormat = enS2PFormat.RI
-     End If
-    ElseIf Spt2.Count = 9 Then
-     ReDim S2Pval(0 To 8)
-     For I = 0 To 8
-      ' String to Double uses the current culture, as does ToString when writing. A non-numeric
-      ' token throws InvalidCastException.
-      S2Pval(I) = Spt2(I)
+  Try
+   Do
+    Lines = SR.ReadLine
+    If IsNothing(Lines) Then Exit Do
+    Line = Lines.Trim
+    ' Lines starting with ! are comments. Only lines of exactly nine tokens become data, so a data
+    ' line with a trailing comment is skipped.
+    If Line <> "" AndAlso Not Line.Substring(0, 1) = "!" Then
+     Spt = Line.Split(" "c, vbTab.ToCharArray()(0))
+     Spt2 = New List(Of String)
+     For I = 0 To UBound(Spt)
+      If Not Spt(I) = "" Then Spt2.Add(Spt(I))
      Next I
-     Lis.Add(S2Pval)
+     If Line.Substring(0, 1) = "#" Then
+      ' The option line's unit and format are told by their values wherever they stand, GHz and MA
+      ' where the line leaves them out. The R value is not read.
+      Dim U As String = "GHZ", F As String = "MA"
+      For Each T As String In Spt2
+       Select Case T.ToUpper
+        Case "HZ", "KHZ", "MHZ", "GHZ" : U = T.ToUpper
+        Case "MA", "DB", "RI" : F = T.ToUpper
+       End Select
+      Next
+      If U = "HZ" Then
+       FreqUnit = enFreqUnit.Hz : FreqCoef = 1.0#
+      ElseIf U = "KHZ" Then
+       FreqUnit = enFreqUnit.kHz : FreqCoef = 1000.0#
+      ElseIf U = "MHZ" Then
+       FreqUnit = enFreqUnit.MHz : FreqCoef = 1000000.0#
+      ElseIf U = "GHZ" Then
+       FreqUnit = enFreqUnit.GHz : FreqCoef = 1000000000.0#
+      End If
+      If F = "MA" Then
+       S2PFormat = enS2PFormat.MA
+      ElseIf F = "DB" Then
+       S2PFormat = enS2PFormat.DB
+      ElseIf F = "RI" Then
+       S2PFormat = enS2PFormat.RI
+      End If
+     ElseIf Spt2.Count = 9 Then
+      ReDim S2Pval(0 To 8)
+      For I = 0 To 8
+       ' String to Double uses the current culture, as does ToString when writing. A non-numeric
+       ' token throws InvalidCastException.
+       S2Pval(I) = Spt2(I)
+      Next I
+      Lis.Add(S2Pval)
+     End If
     End If
-   End If
-  Loop
-  SR.Close()
+   Loop
+  Finally
+   SR.Close()
+  End Try
   ' With no data lines, both arrays end up empty.
   ReDim Freq(0 To Lis.Count - 1), S(0 To Lis.Count - 1)
   For I = 0 To Lis.Count - 1
