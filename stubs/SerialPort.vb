@@ -162,7 +162,7 @@ Namespace IO.Ports
         End Sub
 
         Public Sub DiscardInBuffer()
-            tcflush(Fd, TCIFLUSH)
+            If tcflush(Fd, TCIFLUSH) <> 0 Then Throw New IOException(PortName & ": flush failed, errno " & Marshal.GetLastWin32Error())
             SyncLock RecvQueue
                 RecvQueue.Clear()
             End SyncLock
@@ -188,7 +188,7 @@ Namespace IO.Ports
         End Function
         <DllImport("libc", EntryPoint:="close")> Private Shared Function close(ByVal fd As Integer) As Integer
         End Function
-        <DllImport("libc")> Private Shared Function tcflush(ByVal fd As Integer, ByVal queue As Integer) As Integer
+        <DllImport("libc", SetLastError:=True)> Private Shared Function tcflush(ByVal fd As Integer, ByVal queue As Integer) As Integer
         End Function
     End Class
 End Namespace

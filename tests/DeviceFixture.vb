@@ -14,6 +14,11 @@ Public Class DeviceFixture
     Public Form As SelviLix_Frm
     ''' <summary>What the window showed when it first came up: model, maximum range, data length, tab pages.</summary>
     Public AtStart As (String, String, String, Integer)
+    ''' <summary>
+    ''' What a click of ClickLater threw. Windows shows such an exception in a dialog and goes on;
+    ''' Mono would end the process, so the fixture keeps it for the test.
+    ''' </summary>
+    Public ClickFailure As Exception
     Private ReadOnly Pending As New Queue(Of Action)
 
     ''' <summary>Where Ini.PathIni() points, without the backslash that MONO_IOMAP maps.</summary>
@@ -126,7 +131,11 @@ Public Class DeviceFixture
                AddHandler once.Tick, Sub()
                                          If InDisplayTick() Then Exit Sub
                                          once.Stop()
-                                         Button.PerformClick()
+                                         Try
+                                             Button.PerformClick()
+                                         Catch ex As Exception
+                                             ClickFailure = ex
+                                         End Try
                                      End Sub
                once.Start()
            End Sub)

@@ -54,6 +54,21 @@ Public Class MainWindowTests
         Assert.True(Fx.Ui(Function() F.tab1.SelectedTab Is F.tpDetect))
         Fx.Disconnect()
         Assert.True(Fx.Ui(Function() Not F.tab1.Visible AndAlso F.cmdConnect.Text = "Connect"))
+
+        ' A port that cannot be opened, here a link to a plain file, leaves the window disconnected.
+        Dim unopenable As String = "/dev/ttyUSB8", plain As String = Path.GetTempFileName()
+        Process.Start("ln", "-sf " & plain & " " & unopenable).WaitForExit()
+        Try
+            Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmbSerialPort.Items.Contains(unopenable))))
+            Assert.Throws(Of TargetInvocationException)(Sub() Fx.Ui(Sub()
+                                                                      F.cmbSerialPort.SelectedItem = unopenable
+                                                                      F.cmdConnect.PerformClick()
+                                                                  End Sub))
+            Assert.True(Fx.Ui(Function() Not F.tab1.Visible AndAlso F.cmdConnect.Text = "Connect"))
+        Finally
+            File.Delete(unopenable)
+            File.Delete(plain)
+        End Try
     End Sub
 
     <Fact>

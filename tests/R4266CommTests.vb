@@ -56,7 +56,9 @@ Public Class R4266CommTests
             Thread.Sleep(200)
             Assert.Empty(comm.SigProcList)
             comm.FlgStoreData = True
-            Assert.True(DeviceFixture.WaitUntil(Function() comm.SigProcList.Count >= 5))
+            ' The third payload byte carries bits 14 to 19 only, so this frame is &H70 << 7 = 14336.
+            Fx.Device.Inject(&H80, 0, &H40, &H70, 0)
+            Assert.True(DeviceFixture.WaitUntil(Function() comm.SigProcList.Count >= 5 AndAlso comm.SigProcList.ToArray().Contains(14336)))
             ' Mean power of 32 samples of an echo of 120 counts: about 120^2 = 14400.
             Assert.All(comm.SigProcList.ToArray(), Sub(v) Assert.InRange(v, 11000, 18000))
         End Using

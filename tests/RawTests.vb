@@ -41,6 +41,17 @@ Public Class RawTests
         Fx.Device.OutputMode = 0
         Assert.Equal("Timeout", Fx.AnswerMessageBox(Fx.WaitModal("MessageBoxForm")))
         Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmdStartStopRaw.Text = "Start")))
+
+        ' With the module unplugged every pass fails at once, and Stop still ends the loop.
+        Fx.Device.Stop()
+        Try
+            Fx.ClickLater(F.cmdStartStopRaw)
+            Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmdStartStopRaw.Text = "Stop")))
+            Fx.Ui(Sub() F.cmdStartStopRaw.PerformClick())
+            Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmdStartStopRaw.Text = "Start")))
+        Finally
+            Fx.Device.Start()
+        End Try
         Fx.Disconnect()
     End Sub
 
@@ -127,6 +138,18 @@ Public Class RawTests
         Assert.Equal(2, lines.Length)
         Assert.Equal(",VppI,VppQ", lines(0))
         Assert.All(lines(1).Split(","c).Skip(1), Sub(v) Assert.InRange(CDbl(v), 0.6, 0.9))
+
+        ' A file in the way of the capture folder fails the series at once: its summary is closed
+        ' and the buttons are back.
+        Dim blocked As String = Path.Combine(Path.GetTempPath(), "selvilix-blocked.csv")
+        File.Delete(blocked)
+        File.WriteAllText(Path.ChangeExtension(blocked, Nothing), "")
+        Fx.AnswerFileDialog(Fx.ClickToModal(F.cmdDataSaveRawMulti, "DialogForm"), blocked)
+        Assert.True(DeviceFixture.WaitUntil(Function() Fx.ClickFailure IsNot Nothing))
+        Assert.IsAssignableFrom(Of IOException)(Fx.ClickFailure)
+        Assert.True(Fx.Ui(Function() F.cmdDataSaveRawMulti.ForeColor = Color.Black AndAlso F.cmdDataSaveRaw.Enabled AndAlso F.cmdConnect.Enabled))
+        Assert.Equal({",VppI,VppQ"}, File.ReadAllLines(blocked))
+        Fx.ClickFailure = Nothing
         Fx.Disconnect()
     End Sub
 

@@ -250,7 +250,7 @@ Public Class R4266Comm
     Private Function DecodeSigProc()
         Return ((RecvBuf(0) And (Not &HC0)) << 26) Or _
                   ((RecvBuf(1) And (Not &HC0)) << 20) Or _
-                  ((RecvBuf(2) And (Not &H80)) << 14) Or _
+                  ((RecvBuf(2) And (Not &HC0)) << 14) Or _
                   ((RecvBuf(3) And (Not &H80)) << 7) Or _
                   (RecvBuf(4) And (Not &H80))
     End Function

@@ -121,6 +121,9 @@ Partial Public Class SelviLix_Frm
     '-----------------------------------------------------------------------
     Private Sub Connect()
 
+        '通信
+        Comm = New R4266Comm(cmbSerialPort.Text, CInt(cmbBaudRate.Text))
+
         '接続中にする
         FlgConnect = True
         '接続ボタンの表示切り換え
@@ -129,10 +132,6 @@ Partial Public Class SelviLix_Frm
         'タブの表示
         tab1.Visible = True
         tlpLeftUnder.Visible = True
-
-
-        '通信
-        Comm = New R4266Comm(cmbSerialPort.Text, CInt(cmbBaudRate.Text))
 
         '現在の動作モードによってタブを決定
         Select Case CType(Comm.CheckMode(), R4266Comm.R4266OutputMode)
@@ -207,11 +206,12 @@ Partial Public Class SelviLix_Frm
             tab1.Visible = False
             cmdOutputDetectLeft.Visible = False
             cmdOutputSigProcLeft.Visible = False
-            cmdOutputRawLeft.Visible = True
+            cmdOutputRawLeft.Visible = FlgHiddenCmd.Value
 
             cmdConnect.Text = "Connect"
             cmdConnect.Enabled = False
             cmdConnect.ForeColor = Color.Black
+            If FlgConnect Then Comm.Dispose()
             FlgConnect = False
         End If
 

@@ -394,6 +394,7 @@ Partial Public Class SelviLix_Frm
 #Region "USB I/F Test"
     Private Sub SelviLix_Frm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Ini.WriteIni()
+        If FlgDumpUART Then Dump.Close()
         End
     End Sub
 
@@ -423,8 +424,9 @@ Partial Public Class SelviLix_Frm
                 ret = Meas1Raw(CInt(CDbl(cmbDataLengthRaw.Text)), True, XScaleVt.Disp, 0, 0)
                 Application.DoEvents()
             Catch ex As Exception
-                ' A failing pass counts as success, so the loop keeps running.
+                ' A failing pass counts as success, so the loop keeps running and Stop can end it.
                 ret = 0
+                Application.DoEvents()
             End Try
             Select Case ret
                 Case 1
@@ -543,39 +545,44 @@ Partial Public Class SelviLix_Frm
 
         ' Summary file with one row per capture: timestamp, VppI, VppQ.
         Dim sw As New StreamWriter(PathDst, False, System.Text.Encoding.GetEncoding("shift-jis"))
-        sw.WriteLine(",VppI,VppQ")
-        Do While FlgSaveMultiRaw
-            Dim DirNameData As String = Path.GetDirectoryName(PathDst) & "\" &
-                Path.GetFileNameWithoutExtension(PathDst)
-            If Not Directory.Exists(DirNameData) Then
-                Directory.CreateDirectory(DirNameData)
-            End If
-            Dim DateTimeNow As Date = DateTime.Now
-            ' Each capture goes to its own file named to the second, inside a folder named after
-            ' the chosen file.
-            Dim PathDstTmp As String = DirNameData & "\" & DateTimeNow.ToString("yyyyMMddHHmmss") & _
-                ".csv"
+        ' A capture that throws still closes the summary and gives the buttons back.
+        Try
+            sw.WriteLine(",VppI,VppQ")
+            Do While FlgSaveMultiRaw
+                Dim DirNameData As String = Path.GetDirectoryName(PathDst) & "\" &
+                    Path.GetFileNameWithoutExtension(PathDst)
+                If Not Directory.Exists(DirNameData) Then
+                    Directory.CreateDirectory(DirNameData)
+                End If
+                Dim DateTimeNow As Date = DateTime.Now
+                ' Each capture goes to its own file named to the second, inside a folder named after
+                ' the chosen file.
+                Dim PathDstTmp As String = DirNameData & "\" & DateTimeNow.ToString("yyyyMMddHHmmss") & _
+                    ".csv"
 
-            Dim VppI, VppQ As Double
-            ' 60000 samples is 60 s at 1 ms per sample.
-            ret = Meas1Raw(60000, False, XScaleVt.SaveMulti, VppI, VppQ, PathDstTmp)
-            sw.WriteLine("{0},{1},{2}", DateTimeNow, VppI, VppQ)
+                Dim VppI, VppQ As Double
+                ' 60000 samples is 60 s at 1 ms per sample.
+                ret = Meas1Raw(60000, False, XScaleVt.SaveMulti, VppI, VppQ, PathDstTmp)
+                sw.WriteLine("{0},{1},{2}", DateTimeNow, VppI, VppQ)
 
-            ' Errors are reported, but the series continues.
-            Select Case ret
-                Case 1
-                    MsgBox("AD data read failure")
-                Case 2
-                    MsgBox("Timeout")
-            End Select
-        Loop
-        sw.Close()
+                ' Errors are reported, but the series continues.
+                Select Case ret
+                    Case 1
+                        MsgBox("AD data read failure")
+                    Case 2
+                        MsgBox("Timeout")
+                End Select
+            Loop
+        Finally
+            sw.Close()
+            FlgSaveMultiRaw = False
 
-        cmdDataSaveRaw.Enabled = True
-        cmdDataSaveRawMulti.Text = "Save Data" & vbNewLine & "(連続保存開始)"
-        cmdDataSaveRawMulti.ForeColor = Color.Black
-        cmdConnect.Enabled = True
-        cmdStartStopRaw.Enabled = True
+            cmdDataSaveRaw.Enabled = True
+            cmdDataSaveRawMulti.Text = "Save Data" & vbNewLine & "(連続保存開始)"
+            cmdDataSaveRawMulti.ForeColor = Color.Black
+            cmdConnect.Enabled = True
+            cmdStartStopRaw.Enabled = True
+        End Try
     End Sub
 
     ''' <summary>
