@@ -52,6 +52,7 @@ Public Class RawTests
         Finally
             Fx.Device.Start()
         End Try
+        Assert.True(DeviceFixture.WaitUntil(Function() Fx.Ui(Function() F.cmbSerialPort.Items.Contains(DeviceFixture.Link))))
         Fx.Disconnect()
     End Sub
 
