@@ -120,19 +120,19 @@ Public Class R4266Comm
     ''' command and waits TimeOutmsec, so a failure takes about three times TimeOutmsec.
     ''' </summary>
     Public Function SendCmdWithWaitCmd(ByVal SendCmd1 As Byte, ByVal SendCmd2 As Byte, ByVal RecvCmd1 As Byte, ByVal RecvCmd2 As Byte, ByVal TimeOutmsec As Integer) As Boolean
-        Dim flgErr As Boolean = False
+        Dim FlgReceived As Boolean = False
 
         Dim CntErrRetry As Integer = 0
         Do
             SendCmd(SendCmd1, SendCmd2)
             If WaitCmd(RecvCmd1, RecvCmd2, TimeOutmsec) Then
-                flgErr = True
+                FlgReceived = True
                 Exit Do
             Else
                 CntErrRetry += 1
             End If
         Loop While CntErrRetry < WaitCmdRetryNum
-        Return flgErr
+        Return FlgReceived
     End Function
 
     ''' <summary>
@@ -163,8 +163,7 @@ Public Class R4266Comm
 
         Dim LastChkTime As DateTime = Now()
         Do
-            Dim Cnt As Integer = Port.BytesToRead
-            If Cnt > 0 Then
+            If Port.BytesToRead > 0 Then
                 ReadData = CByte(Port.ReadByte)
                 ' A byte equal to Cmd1 re-arms the match, so Cmd1 Cmd1 Cmd2 still matches. Any
                 ' other byte disarms it.
@@ -223,7 +222,7 @@ Public Class R4266Comm
                             If CntRecv <= 4 Then
                                 RecvBuf(CntRecv) = ReadRawBuf(i)
                                 If FlgStoreData AndAlso CntRecv = 4 Then
-                                    SigProcList.Add(CInt(DecodeSigProc()))
+                                    SigProcList.Add(DecodeSigProc())
                                 End If
                             End If
                         Case R4266OutputMode.Raw
@@ -247,7 +246,7 @@ Public Class R4266Comm
     ''' The header's low 6 bits form the top bits, and the payload bytes supply the lower bits. For
     ''' example, header &amp;H80 with payload 0, 0, 1, 0 gives 128.
     ''' </summary>
-    Private Function DecodeSigProc()
+    Private Function DecodeSigProc() As Integer
         Return ((RecvBuf(0) And (Not &HC0)) << 26) Or _
                   ((RecvBuf(1) And (Not &HC0)) << 20) Or _
                   ((RecvBuf(2) And (Not &HC0)) << 14) Or _
@@ -262,19 +261,19 @@ Public Class R4266Comm
     ''' Detect. The decoder is detached meanwhile, and the counted bytes stay queued for the next
     ''' DataReceived call.
     ''' </summary>
-    Public Function CheckMode()
+    Public Function CheckMode() As R4266OutputMode
         RemoveHandler Port.DataReceived, AddressOf DataReceivedHandler
-        Dim DetectCheckRangeMin As Integer = &HF0
-        Dim DetectCheckRangeMax As Integer = 360
-        Dim SigProcCheckRangeMin As Integer = &HC
-        Dim SigProcCheckRangeMax As Integer = &H13
+        Dim RawCheckRangeMin As Integer = 240
+        Dim RawCheckRangeMax As Integer = 360
+        Dim SigProcCheckRangeMin As Integer = 12
+        Dim SigProcCheckRangeMax As Integer = 19
 
         Dim BytesInQue As Integer
         Port.DiscardInBuffer()
         Threading.Thread.Sleep(100)
 
         BytesInQue = Port.BytesToRead
-        If DetectCheckRangeMin <= BytesInQue And BytesInQue <= DetectCheckRangeMax Then
+        If RawCheckRangeMin <= BytesInQue And BytesInQue <= RawCheckRangeMax Then
             OutputMode = R4266OutputMode.Raw
         ElseIf SigProcCheckRangeMin <= BytesInQue And BytesInQue <= SigProcCheckRangeMax Then
             OutputMode = R4266OutputMode.SigProc

@@ -134,7 +134,7 @@ Partial Public Class SelviLix_Frm
         tlpLeftUnder.Visible = True
 
         '現在の動作モードによってタブを決定
-        Select Case CType(Comm.CheckMode(), R4266Comm.R4266OutputMode)
+        Select Case Comm.CheckMode()
             Case R4266Comm.R4266OutputMode.Detect
                 If Isja() Then
                     lblOutput.Text = "接近離反"

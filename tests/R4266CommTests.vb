@@ -16,7 +16,7 @@ Public Class R4266CommTests
         Comm.ChangeOutputMode(Target)
         Dim seen As Mode
         For i As Integer = 1 To 3
-            seen = CType(Comm.CheckMode(), Mode)
+            seen = Comm.CheckMode()
             If seen = Target Then Exit For
         Next
         Return seen
