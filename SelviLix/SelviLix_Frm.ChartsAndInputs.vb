@@ -95,7 +95,7 @@ Partial Public Class SelviLix_Frm
         chartVtRaw.ChartAreas(0).AxisX.Minimum = 0
         ' The combo value is divided by 1000 for the axis, so "2000" gives an axis from 0 to 2.
         ' Non-numeric text makes CDbl throw.
-        chartVtRaw.ChartAreas(0).AxisX.Maximum = CDbl(cmbDataLengthRaw.Text) / 1000
+        chartVtRaw.ChartAreas(0).AxisX.Maximum = CDbl(cmbDataLengthRaw.Text) / R4266Comm.SampleRate
         chartVtRaw.ChartAreas(0).AxisX.Interval = CalcInterval(chartVtRaw.ChartAreas(0).AxisX.Maximum - chartVtRaw.ChartAreas(0).AxisX.Minimum)
     End Sub
 

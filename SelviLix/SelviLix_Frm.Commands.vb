@@ -486,7 +486,7 @@ Partial Public Class SelviLix_Frm
             End If
 
             ' The entry is in seconds. At 1 ms per sample, 5 gives 5000 samples.
-            ret = Meas1Raw(txtDataSaveLengthRaw.Text * 1000, False, XScaleVt.Save, 0, 0, PathDst)
+            ret = Meas1Raw(txtDataSaveLengthRaw.Text * R4266Comm.SampleRate, False, XScaleVt.Save, 0, 0, PathDst)
             Select Case ret
                 Case 1
                     MsgBox("AD data read failure")
@@ -594,10 +594,10 @@ Partial Public Class SelviLix_Frm
                               ByVal enumXScaleVt As XScaleVt,
                               ByRef VppI As Double, ByRef VppQ As Double,
                               Optional ByVal PathDst As String = "") As Integer
-        Dim ind, ind2, Err, N_SumOld As Integer
+        Dim ind, ind2, N_SumOld As Integer
         Dim dt As Double
-        Dim ntmp As Integer
-        Dim Now2 As Date
+        Dim SecElapsed As Integer
+        Dim DateTimeStart As Date
         Dim Vdd As Double
         Dim StdI, StdQ As Double
         Const nplt As Integer = 2
@@ -605,16 +605,12 @@ Partial Public Class SelviLix_Frm
         Dim Vdc_ave As Double()
         Dim ac(nplt)() As Double
         Dim ff(nplt)() As Double
-        Dim SPS As Double
+        Dim FreqStep As Double
         Dim Z As Complex()()
         Dim abs As Double()()
         Dim sw As StreamWriter
 
-        dt = 0.001
-
-        Err = 0
-
-        Dim NumInput As Double = Math.Max(2 * dt * dnum, 1)
+        dt = 1 / R4266Comm.SampleRate
 
         For ind = 0 To nplt
             ReDim tr(ind)(dnum - 1)
@@ -633,30 +629,26 @@ Partial Public Class SelviLix_Frm
                 Thread.Sleep(CountDownWindow.tRemain_msec)
             End If
             If cbTickBeepRaw.Checked Then
-                CountDownWindow.Start(dnum / 1000, True, False, cbToneAscend.Checked)
+                CountDownWindow.Start(dnum / R4266Comm.SampleRate, True, False, cbToneAscend.Checked)
             End If
         End If
 
-        Now2 = DateTime.Now
+        DateTimeStart = DateTime.Now
         prgbMeas.Maximum = dnum
         Comm.DiscardInBuffer()
         Comm.FlgStoreData = True
         Dim ADDrate As Integer = 0
         N_SumOld = 0
-        Dim Now As Date = DateTime.Now
-        Dim Timer As TimeSpan
         Dim T1_sec As Integer
         T1_sec = 0
         Do While Comm.ADList.Count < dnum
             prgbMeas.Value = Math.Min(Comm.ADList.Count, dnum)
 
-            Now = DateTime.Now
-            Timer = Now - Now2
-            ntmp = Int(Timer.TotalSeconds)
+            SecElapsed = Int((DateTime.Now - DateTimeStart).TotalSeconds)
             ' The rate is checked once per whole-second change. A second with no new samples
             ' returns 2 before anything is plotted or saved.
-            If ntmp <> T1_sec Then
-                T1_sec = ntmp
+            If SecElapsed <> T1_sec Then
+                T1_sec = SecElapsed
                 ADDrate = Comm.ADList.Count - N_SumOld
                 N_SumOld = Comm.ADList.Count
 
@@ -669,7 +661,7 @@ Partial Public Class SelviLix_Frm
             Application.DoEvents()
         Loop
         ' Average sample rate over the whole capture, in samples per second.
-        txtDataRate.Text = dnum / (DateTime.Now - Now2).TotalSeconds
+        txtDataRate.Text = dnum / (DateTime.Now - DateTimeStart).TotalSeconds
         Comm.FlgStoreData = False
 
         For ind = 0 To dnum - 1
@@ -732,11 +724,11 @@ Partial Public Class SelviLix_Frm
             ReDim abs(nplt)
             ' Frequency spacing per bin in Hz: 1 / (0.001 * dnum). Example: 1000 samples give 1 Hz
             ' per bin, and 60000 give about 0.0167 Hz.
-            SPS = 1 / dt / dnum
+            FreqStep = 1 / dt / dnum
             ReDim Z(0)(dnum - 1)
             ReDim abs(0)(dnum - 1)
             For ind = 0 To dnum - 1
-                Z(0)(ind) = ind * SPS
+                Z(0)(ind) = ind * FreqStep
                 abs(0)(ind) = Z(0)(ind).Re
             Next
             For ind = 1 To 2
@@ -762,8 +754,8 @@ Partial Public Class SelviLix_Frm
             sw.WriteLine("{0},{1}", Path.GetFileNameWithoutExtension(Application.ExecutablePath),
                          File.GetLastWriteTime(Application.ExecutablePath))
             ' Length in seconds, since each sample is 1 ms apart.
-            sw.WriteLine("MeasLength,{0}", dnum / 1000)
-            sw.WriteLine("Start,{0},End,{1}", Now2, DateTime.Now)
+            sw.WriteLine("MeasLength,{0}", dnum / R4266Comm.SampleRate)
+            sw.WriteLine("Start,{0},End,{1}", DateTimeStart, DateTime.Now)
             sw.WriteLine("Vdd,{0}", Vdd)
             sw.WriteLine("DataLength,{0}", dnum)
             sw.WriteLine()
