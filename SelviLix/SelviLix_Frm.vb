@@ -67,10 +67,9 @@ Partial Public Class SelviLix_Frm
     'Panel用(かわいい)の定数(いじらなくてOK)
     Private RangeMax As Double
     ''' <summary>
-    ''' This value is in minutes, as the note says. 60 minutes is 3600 seconds, or 3,600,000 ms when
-    ''' compared with millisecond values such as SPSAveTimeLen_msec.
+    ''' The length of one multi save capture in seconds, where the Vt chart's X axis ends.
     ''' </summary>
-    Private Const MultiSaveTimeLen As Double = 60 '分単位で受け付ける
+    Private Const MultiSaveTimeLen As Double = 60
 
     '部品を定義(ジグワンド)
     Private Comm As R4266Comm
