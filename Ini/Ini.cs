@@ -59,7 +59,7 @@ public class Ini
 		}
 
 		// 配列サイズ変更
-		Items = new IniItems[(int)Math.Round(Prms.Length / 2.0 - 1) + 1];
+		Items = new IniItems[Prms.Length / 2];
 
 		for( k = 0; k <= Prms.Length - 1; k += 2) {
             // Each name is followed by its object, so Prms = {"a", box1, "b", box2} gives Items[0]
@@ -120,13 +120,13 @@ public class Ini
 	public void WriteIni()
 	{
     int k;
-		StreamWriter fso = new StreamWriter(PathIni(), false, System.Text.Encoding.GetEncoding("shift-jis"));
+		StreamWriter cFileOut = new StreamWriter(PathIni(), false, System.Text.Encoding.GetEncoding("shift-jis"));
 		try {
 			for ( k = 0; k <= Items.Length - 1 ; k++) {
-					fso.WriteLine(Items[k].ToString());
+					cFileOut.WriteLine(Items[k].ToString());
 			}
 		} finally {
-			fso.Close();
+			cFileOut.Close();
 		}
 	}
 	// INIファイルのパスを絶対パス名で返す
@@ -146,9 +146,8 @@ public class Ini
 		public IniItems(string Name, ref object Item)
 		{
             this.Name = Name;
-            // TypeName gives "Nothing" for null, so a null object is rejected here rather than
-            // failing later on GetType.
-            if (Microsoft.VisualBasic.CompilerServices.Operators.CompareString(Information.TypeName(Item), "Nothing", false) == 0)
+            // A null object is rejected here rather than failing later on GetType.
+            if (Item == null)
 			{
 				throw new System.ApplicationException("Ini.IniItems.New(ByVal Name As String, ByVal Item As Object) : IniクラスのItemsには必ず初期化済のオブジェクトを使用してください。未初期化の文字列はNothing扱いになりますので特に注意してください。Name=" + Name + " TypeName(Item)=" + Information.TypeName(Item));
 			}
@@ -176,38 +175,38 @@ public class Ini
 			// "Is"を使うには、１つずつ" If type Is X Then"のように判定するしかないので switchで済ます
 			switch (type)
 			{
-				case var @case when @case.Equals(typeof(StringIni)):
+				case var t when t.Equals(typeof(StringIni)):
 					((StringIni)Item).Value = Str;
 					break;
-				case var case1 when case1.Equals(typeof(IntIni)):
+				case var t when t.Equals(typeof(IntIni)):
 					((IntIni)Item).Value = Conversions.ToInteger(Str);
 					break;
-				case var case2 when case2.Equals(typeof(DoubleIni)):
+				case var t when t.Equals(typeof(DoubleIni)):
 					((DoubleIni)Item).Value = Conversions.ToDouble(Str);
 					break;
-				case var case3 when case3.Equals(typeof(int)):
+				case var t when t.Equals(typeof(int)):
 					// For a boxed int or double only the Item field is replaced; the variable
 					// handed to the constructor never sees the new value.
 					Item = Conversions.ToInteger(Str);
 					break;
-				case var case4 when case4.Equals(typeof(double)):
+				case var t when t.Equals(typeof(double)):
 					Item = Conversions.ToDouble(Str);
 					break;
-				case var case5 when case5.Equals(typeof(BoolIni)):
+				case var t when t.Equals(typeof(BoolIni)):
 					((BoolIni)Item).Value = Conversions.ToBoolean(Str);
 					break;
-				case var case6 when case6.Equals(typeof(TextBox)):
+				case var t when t.Equals(typeof(TextBox)):
 					((TextBox)Item).Text = Str;
 					break;
-				case var case7 when case7.Equals(typeof(CheckBox)):
+				case var t when t.Equals(typeof(CheckBox)):
 					((CheckBox)Item).Checked = Conversions.ToBoolean(Str);
 					break;
-				case var case8 when case8.Equals(typeof(ComboBox)):
+				case var t when t.Equals(typeof(ComboBox)):
 					// すこし遅いかもだけど、ComboBoxには、selectedindex=0をIni.New内でしているので対策
 					// 重要なComboBoxには、必ずリストを作っておくこと。
 					SetComboBox((ComboBox)Item, Str);
 					break;
-				case var case9 when case9.Equals(typeof(TrackBar)):
+				case var t when t.Equals(typeof(TrackBar)):
 					((TrackBar)Item).Value = Conversions.ToInteger(Str);
 					break;
 
@@ -242,32 +241,32 @@ public class Ini
 			switch (type)
 			{
 				// 変数文字として見てね＞＞　　コントロール内のValueを返す
-				case var @case when @case.Equals(typeof(StringIni)):
+				case var t when t.Equals(typeof(StringIni)):
 					return Name + "," + ((StringIni)Item).Value;
 
-				case var case1 when case1.Equals(typeof(IntIni)):
+				case var t when t.Equals(typeof(IntIni)):
 					return Name + "," + Item.ToString();
 
-				case var case2 when case2.Equals(typeof(DoubleIni)):
+				case var t when t.Equals(typeof(DoubleIni)):
 					return Name + "," + Item.ToString();
 
-				case var case3 when case3.Equals(typeof(int)) || case3.Equals(typeof(double)):
+				case var t when t.Equals(typeof(int)) || t.Equals(typeof(double)):
 					return Name + "," + Item.ToString();
 
-				case var case4 when case4.Equals(typeof(BoolIni)):
+				case var t when t.Equals(typeof(BoolIni)):
 					return Name + "," + Item.ToString();
 
 				// 実体文字＞＞　と同じでコントロールのプロパティを返す
-				case var case5 when case5.Equals(typeof(TextBox)):
+				case var t when t.Equals(typeof(TextBox)):
 					return Name + "," + ((TextBox)Item).Text;
 
-				case var case6 when case6.Equals(typeof(ComboBox)):
+				case var t when t.Equals(typeof(ComboBox)):
 					return Name + "," + ((ComboBox)Item).Text;
 
-				case var case7 when case7.Equals(typeof(CheckBox)):
+				case var t when t.Equals(typeof(CheckBox)):
 					return Name + "," + ((CheckBox)Item).Checked.ToString();
 
-				case var case8 when case8.Equals(typeof(TrackBar)):
+				case var t when t.Equals(typeof(TrackBar)):
 					return Name + "," + ((TrackBar)Item).Value.ToString();
 
 				default:
