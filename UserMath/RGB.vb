@@ -13,8 +13,7 @@ Public Structure RGB
   Me.R = RMax * R / Scale : Me.G = GMax * G / Scale : Me.B = BMax * B / Scale
  End Sub
  Public Shared Function FromHSV(ByVal H As Double, ByVal S As Double, ByVal V As Double) As RGB
-  Dim Work As New HSV(H, S, V)
-  Return FromHSV(Work)
+  Return FromHSV(New HSV(H, S, V))
  End Function
  Public Shared Function FromHSV(ByVal HSV As HSV) As RGB
   Return ColorConverter.ToRgb(HSV)
