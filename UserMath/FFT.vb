@@ -304,7 +304,7 @@ Public Module FFT
         Dim oRe(UBound(YData)) As Double
         Dim oIm(UBound(YData)) As Double
         Dim Spectrum(UBound(YData)) As Complex
-        Dim WindFunc As Double
+        Dim WindowCorrection As Double
 
         ' Working on a copy keeps the caller's YData unchanged by trend removal and windowing.
         Dim YDataN(UBound(YData)) As Double
@@ -339,10 +339,10 @@ Public Module FFT
             ' Any value other than 0 (no window) or 1 (Hann) throws here, before any windowing, so
             ' the window loop only needs Case 1.
             Case 0
-                WindFunc = 1
+                WindowCorrection = 1
 
             Case 1
-                WindFunc = 2
+                WindowCorrection = 2
 
             Case Else
                 Throw New ApplicationException("Function FFT2n(ByVal YData() As Double, Optional ByVal WindowFunc As Integer = 1, Optional ByVal FlgDCCut As Boolean = False) As Complex()" & vbCr & "WindowFuncが不正です。")
@@ -373,10 +373,10 @@ Public Module FFT
         'スペクトラム計算
         For i = 0 To UBound(YDataN)
             ' 2/N turns the two-sided DFT into a single-sided amplitude. A sine of amplitude A on
-            ' bin k gives |X[k]| = A·N/2, so the result is A. WindFunc = 2 undoes the 0.5 coherent
-            ' gain of the Hann window. Bin 0 gets the same factor, so an unwindowed constant c
-            ' reads 2c.
-            Spectrum(i) = New Complex(oRe(i), oIm(i)) * WindFunc * 2 / YDataN.Length
+            ' bin k gives |X[k]| = A·N/2, so the result is A. WindowCorrection = 2 undoes the 0.5
+            ' coherent gain of the Hann window. Bin 0 gets the same factor, so an unwindowed
+            ' constant c reads 2c.
+            Spectrum(i) = New Complex(oRe(i), oIm(i)) * WindowCorrection * 2 / YDataN.Length
         Next
 
         Return Spectrum
@@ -542,8 +542,8 @@ Public Module FFT
 
     ''' <summary>スペクトルから時系列信号を取得する</summary>
     Public Function RawIFFT(ByVal Vfa() As Complex) As Double()
-        Dim lp As Double() = Nothing
-        Return RawIFFT(Vfa, lp)
+        Dim ImPart As Double() = Nothing
+        Return RawIFFT(Vfa, ImPart)
     End Function
 
     ''' <summary>スペクトルから時系列信号を取得する</summary>
@@ -553,7 +553,7 @@ Public Module FFT
         'This FFT function can be calculated only within 2^n space,don't insert other space.
         Dim oRe(UBound(Vfa)) As Double
         Dim oIm(UBound(Vfa)) As Double
-        Dim FFT(UBound(Vfa)) As Double
+        Dim RePart(UBound(Vfa)) As Double
         ReDim ImPart(UBound(Vfa))
 
         Dim i As Integer
@@ -571,15 +571,15 @@ Public Module FFT
         ' mod N, so reading the output in reverse order yields the inverse. No 1/N is applied here
         ' because RawFFT already divides by N, so RawIFFT(RawFFT(v)) returns v up to rounding.
         ' Vfa's length must be a power of two.
-        FFT(0) = oRe(0)
+        RePart(0) = oRe(0)
         ImPart(0) = oIm(0)
 
         For i = 1 To UBound(Vfa)
-            FFT(i) = oRe(UBound(oRe) - i + 1)
+            RePart(i) = oRe(UBound(oRe) - i + 1)
             ImPart(i) = oIm(UBound(oRe) - i + 1)
         Next
 
-        Return FFT
+        Return RePart
 
     End Function
 
