@@ -23,19 +23,19 @@ Public Class SParam
  End Sub
 
  Public Sub ReadS2P(ByVal PathS2P As String)
-  Dim Lines As String, Line As String, I As Integer
+  Dim RawLine As String, Line As String, I As Integer
   Dim Lis As New List(Of Double())
   Dim S2Pval() As Double, Spt() As String, Spt2 As List(Of String)
   Dim SR As New StreamReader(PathS2P, System.Text.Encoding.GetEncoding("shift-jis"))
   Try
    Do
-    Lines = SR.ReadLine
-    If IsNothing(Lines) Then Exit Do
-    Line = Lines.Trim
+    RawLine = SR.ReadLine
+    If IsNothing(RawLine) Then Exit Do
+    Line = RawLine.Trim
     ' Lines starting with ! are comments. Only lines of exactly nine tokens become data, so a data
     ' line with a trailing comment is skipped.
     If Line <> "" AndAlso Not Line.Substring(0, 1) = "!" Then
-     Spt = Line.Split(" "c, vbTab.ToCharArray()(0))
+     Spt = Line.Split(" "c, ControlChars.Tab)
      Spt2 = New List(Of String)
      For I = 0 To UBound(Spt)
       If Not Spt(I) = "" Then Spt2.Add(Spt(I))
@@ -112,7 +112,7 @@ Public Class SParam
  ''' Unit and format come from the parameters, not the fields, and the local FreqCoef hides the
  ''' field. R 50 is always written.
  ''' </summary>
- Public Sub WriteS2P(ByVal PathDst As String, ByVal FreqUnit As enFreqUnit, ByVal S2PFomat As enS2PFormat)
+ Public Sub WriteS2P(ByVal PathDst As String, ByVal FreqUnit As enFreqUnit, ByVal S2PFormat As enS2PFormat)
   Dim I As Integer, SW As New StreamWriter(PathDst, False, System.Text.Encoding.GetEncoding("shift-jis"))
   Dim FreqCoef As Double, U As String
   Select Case FreqUnit
@@ -127,7 +127,7 @@ Public Class SParam
    Case Else
     FreqCoef = 1 : U = "Hz"
   End Select
-  Select Case S2PFomat
+  Select Case S2PFormat
    Case enS2PFormat.MA
     SW.WriteLine("# " & U & " S MA R 50")
    Case enS2PFormat.RI
@@ -137,7 +137,7 @@ Public Class SParam
     SW.WriteLine("# " & U & " S dB R 50")
   End Select
   For I = 0 To UBound(Freq)
-   Select Case S2PFomat
+   Select Case S2PFormat
     Case enS2PFormat.MA
      ' Example: 2.4e9 Hz written in GHz prints 2.4.
      SW.WriteLine("{0} {1} {2} {3} {4}", Freq(I) / FreqCoef,
@@ -157,26 +157,23 @@ Public Class SParam
  ''' The angle is in degrees.
  ''' </summary>
  Private Function FromMA(ByVal m As Double, ByVal a As Double) As Complex
-  Dim rr As Double, ii As Double, Work As Complex
+  Dim rr As Double, ii As Double
   rr = m * Math.Cos(a / 180.0# * Math.PI)
   ii = m * Math.Sin(a / 180.0# * Math.PI)
-  Work = New Complex(rr, ii)
-  Return Work
+  Return New Complex(rr, ii)
  End Function
 
  Private Function FromRI(ByVal r As Double, ByVal i As Double) As Complex
-  Dim Work As New Complex(r, i)
-  Return Work
+  Return New Complex(r, i)
  End Function
 
  Private Function FromDB(ByVal dB As Double, ByVal a As Double) As Complex
-  Dim m As Double, rr As Double, ii As Double, Work As Complex
+  Dim m As Double, rr As Double, ii As Double
   ' dB is 20·log10 of the magnitude, so −6 dB gives about 0.501.
   m = Math.Pow(10.0#, dB / 20.0#)
   rr = m * Math.Cos(a / 180.0# * Math.PI)
   ii = m * Math.Sin(a / 180.0# * Math.PI)
-  Work = New Complex(rr, ii)
-  Return Work
+  Return New Complex(rr, ii)
  End Function
 
  Private Function ToMAStr(ByVal S1 As Complex) As String
