@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports SelviLix
 Imports Charting = System.Windows.Forms.DataVisualization.Charting
 
-''' <summary>The main window's jobs, through SelviLix_Frm as the program builds it, against the device stand-in.</summary>
+''' <summary>What the main window does, through SelviLix_Frm as the program builds it, against the device stand-in.</summary>
 <Collection("Device")>
 Public Class MainWindowTests
     Private ReadOnly Fx As DeviceFixture

@@ -1,7 +1,7 @@
 Imports SelviLix
 Imports Charting = System.Windows.Forms.DataVisualization.Charting
 
-''' <summary>The hidden mode's Raw jobs, through SelviLix_Frm, with the device stand-in in Raw output.</summary>
+''' <summary>The hidden mode's Raw capture, charts and saves, through SelviLix_Frm, with the device stand-in in Raw output.</summary>
 <Collection("Device")>
 Public Class RawTests
     Private ReadOnly Fx As DeviceFixture
